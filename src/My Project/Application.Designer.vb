@@ -16,6 +16,10 @@ Namespace My
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.C3D_Ghost_Remove.FormMain
         End Sub
+
+        Private Sub MyApplication_Shutdown(ByVal sender As Object, ByVal e As Global.System.EventArgs) Handles Me.Shutdown
+            If Me.SaveMySettingsOnExit Then My.Settings.Save()
+        End Sub
     End Class
 
 End Namespace
