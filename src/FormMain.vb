@@ -118,8 +118,8 @@ Public Class FormMain
         ' becomes 1144. Text that is not a number at this point throws here.
         iVersionBase = sVersionBase
 
-        'Check the C3D version
-        If iVersionBase < 1144 Then
+        'Check the C3D version, comparing major and minor numbers in turn
+        If New Version(_c3dVersion) < New Version(1, 144) Then
             ShowError("This program needs at least version 1.144 of the C3DServer to run")
             c3d = Nothing
             Me.Close()
