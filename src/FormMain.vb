@@ -340,11 +340,9 @@ Public Class FormMain
 
             If lvMarker.Items.Item(index).Checked Then
                 ShowStatusMessage(String.Format("Deleting Marker {0}", lvMarker.Items.Item(index).SubItems.Item(1).Text))
-                Dim iVar As Integer
-
                 'Add error trap for marker deletion bug in c3d - quantum zen and core 7
                 Try
-                    iVar = _c3d.DeleteMarkerWithParam(index)
+                    _c3d.DeleteMarkerWithParam(index)
                     ' Set only after a successful delete. A failure is reported and the loop goes
                     ' on with the next checked row.
                     _Modified = True
@@ -381,11 +379,9 @@ Public Class FormMain
 
             If lvAnalog.Items.Item(index).Checked Then
                 ShowStatusMessage(String.Format("Deleting Analog {0}", lvAnalog.Items.Item(index).SubItems.Item(1).Text))
-                Dim iVar As Integer
-
                 'Add error trap for analog deletion bug in c3d - quantum zen and core 7
                 Try
-                    iVar = _c3d.DeleteAnalogChannelWithParam(index)
+                    _c3d.DeleteAnalogChannelWithParam(index)
                     _Modified = True
                 Catch ex As Exception
                     ShowError(String.Format("Could not delete Analog {0} : {1}", _
@@ -468,7 +464,6 @@ Public Class FormMain
                                             ByVal sGroup As String, _
                                             ByVal sParam As String) As Integer
 
-        Dim iRtn As Integer = 0
         Dim iIndex As Integer
         Dim iValue As Integer
 
@@ -495,7 +490,7 @@ Public Class FormMain
         If Not m_bDemo Then Exit Sub
         Dim formLic As New FormLicense
         formLic._lic = Me._lic
-        Dim dlgResult As DialogResult = formLic.ShowDialog
+        formLic.ShowDialog()
         status_lic.Text = _lic.ClientEdition
         SetTitle()
         CheckEdition()
@@ -633,7 +628,7 @@ Public Class FormMain
                     If sName.Length <= 0 Or sName.IndexOf("*") >= 0 Then
                         ShowStatusMessageList(item, String.Format("Deleting Channel {0}", sName))
                         Try
-                            Dim x As Integer = c3d.DeleteAnalogChannelWithParam(i)
+                            c3d.DeleteAnalogChannelWithParam(i)
                             iDeleted = iDeleted + 1
                         Catch ex As Exception
                             bError = True
@@ -650,7 +645,7 @@ Public Class FormMain
                     If sName.Length <= 0 Or sName.IndexOf("*") >= 0 Then
                         ShowStatusMessageList(item, String.Format("Deleting Marker {0}", sName))
                         Try
-                            Dim x As Integer = c3d.DeleteMarkerWithParam(i)
+                            c3d.DeleteMarkerWithParam(i)
                             iDeleted = iDeleted + 1
                         Catch ex As Exception
                             bError = True
